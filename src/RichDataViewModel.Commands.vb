@@ -32,7 +32,7 @@ Partial Public Class RichDataViewModel
                 ' Find from position i selects the next whole-word match at or after i, so "cat"
                 ' does not mark "category". When no match follows, the selection stays as it was
                 ' and that match is coloured again.
-                For i As Integer = 1 To specifiedLenght
+                For i As Integer = 0 To specifiedLenght
                     ''*** Suchergebnis hervorheben
                     .ActiveRichTextBox.Find(SearchText.Trim(), i, RichTextBoxFinds.WholeWord)
                     .ActiveRichTextBox.SelectionColor = Color.Red
