@@ -30,13 +30,14 @@ Partial Public Class RichDataViewModel
                 .ActiveRichTextBox.Find(SearchText)
                 Dim specifiedLenght As Integer = .ActiveRichTextBox.TextLength
                 ' Find from position i selects the next whole-word match at or after i, so "cat"
-                ' does not mark "category". When no match follows, the selection stays as it was
-                ' and that match is coloured again.
+                ' does not mark "category". When no match follows, Find returns -1 and leaves the
+                ' selection as it was, so nothing is coloured.
                 For i As Integer = 0 To specifiedLenght
                     ''*** Suchergebnis hervorheben
-                    .ActiveRichTextBox.Find(SearchText.Trim(), i, RichTextBoxFinds.WholeWord)
-                    .ActiveRichTextBox.SelectionColor = Color.Red
-                    .ActiveRichTextBox.SelectionBackColor = Color.Yellow
+                    If .ActiveRichTextBox.Find(SearchText.Trim(), i, RichTextBoxFinds.WholeWord) >= 0 Then
+                        .ActiveRichTextBox.SelectionColor = Color.Red
+                        .ActiveRichTextBox.SelectionBackColor = Color.Yellow
+                    End If
                 Next
                 '*** Zählt wie oft das Wort in der RichTextbox1 gefunden wurde.
                 Dim SearchCount As Integer
@@ -64,11 +65,12 @@ Partial Public Class RichDataViewModel
 #Region "Fonts"
     ''' <summary>
     ''' Toggles bold and keeps italic and underline. A Font cannot be changed, so a new one is built
-    ''' from the family, the size and the combined style.
+    ''' from the family, the size and the combined style. A selection of more than one family or size
+    ''' has no SelectionFont and is left as it is.
     ''' </summary>
     Private Sub BoldRibbonButton_Click()
         If _textData.ActiveRichTextBox Is Nothing OrElse _textData.ActiveRichTextBox.SelectedText.Length = 0 Then Exit Sub
-        If _textData.ActiveRichTextBox Is Nothing Then Exit Sub
+        If _textData.ActiveRichTextBox Is Nothing OrElse _textData.ActiveRichTextBox.SelectionFont Is Nothing Then Exit Sub
         With _textData.ActiveRichTextBox.SelectionFont
             ' IIf returns Object, so assigning it to a FontStyle compiles only with Option Strict
             ' Off.
@@ -91,7 +93,7 @@ Partial Public Class RichDataViewModel
                 If .ActiveRichTextBox.SelectedText.Length = 0 Then Exit Sub
             End If
 
-            If .ActiveRichTextBox Is Nothing Then Exit Sub
+            If .ActiveRichTextBox Is Nothing OrElse .ActiveRichTextBox.SelectionFont Is Nothing Then Exit Sub
             With .ActiveRichTextBox.SelectionFont
                 Dim fntStyle As FontStyle = IIf(Not (.Italic), FontStyle.Italic, FontStyle.Regular)
                 fntStyle = fntStyle + IIf((.Bold), FontStyle.Bold, FontStyle.Regular)
@@ -112,7 +114,7 @@ Partial Public Class RichDataViewModel
                 If .ActiveRichTextBox.SelectedText.Length = 0 Then Exit Sub
             End If
 
-            If .ActiveRichTextBox Is Nothing Then Exit Sub
+            If .ActiveRichTextBox Is Nothing OrElse .ActiveRichTextBox.SelectionFont Is Nothing Then Exit Sub
             With .ActiveRichTextBox.SelectionFont
                 Dim fntStyle As FontStyle = IIf(Not (.Underline), FontStyle.Underline, FontStyle.Regular)
                 fntStyle = fntStyle + IIf((.Bold), FontStyle.Bold, FontStyle.Regular)
@@ -176,6 +178,7 @@ Partial Public Class RichDataViewModel
 
     Private Sub BulletsRibbonButton_Click()
         With _textData
+            If .ActiveRichTextBox Is Nothing Then Exit Sub
             ' The indent doubles as the bullet state: 15 means bullets are on, and any other value
             ' turns them on.
             If .ActiveRichTextBox.BulletIndent = 15 Then
