@@ -268,10 +268,9 @@ Public Class TextDataViewModel
                 ' The extension is upper-cased first, so ".rtf", ".RTF" and ".Rtf" all save as
                 ' rich text; any other extension writes only the plain Text, dropping formatting.
                 If ext <> ".RTF" Then
-                    Dim fs2 As New StreamWriter(saveFiledlg.FileName)
-                    fs2.Write(_textData.ActiveRichTextBox.Text)
-                    fs2.Close()
-                    fs2 = Nothing
+                    Using fs2 As New StreamWriter(saveFiledlg.FileName)
+                        fs2.Write(_textData.ActiveRichTextBox.Text)
+                    End Using
                     ' Clears the selection and puts the caret at the start after a plain-text
                     ' write.
                     _textData.ActiveRichTextBox.SelectionStart = 0
@@ -281,16 +280,17 @@ Public Class TextDataViewModel
                 End If
                 saveFiledlg.Title = "Editor: " & saveFiledlg.FileName.ToString
             ElseIf _textData.ActiveTextBox IsNot Nothing Then
-                Dim fs2 As New StreamWriter(saveFiledlg.FileName)
-                fs2.Write(_textData.ActiveTextBox.Text)
-                fs2.Close()
-                fs2 = Nothing
+                Using fs2 As New StreamWriter(saveFiledlg.FileName)
+                    fs2.Write(_textData.ActiveTextBox.Text)
+                End Using
                 saveFiledlg.Title = "Editor: " & saveFiledlg.FileName.ToString
             End If
         Catch ex As Exception
-            ' Appends one entry per failure to Log.txt in the startup folder, creating the file if
-            ' absent, e.g. a new line, then "timestamp; " and the full exception text. An
-            ' exception thrown while logging is not caught here.
+            ' Tells the user the file was not saved, then appends one entry per failure to Log.txt
+            ' in the startup folder, creating the file if absent, e.g. a new line, then
+            ' "timestamp; " and the full exception text. An exception thrown while logging is not
+            ' caught here.
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Save As")
             IO.File.AppendAllText(_AppPath & "\Log.txt", $"{Environment.NewLine}{Now.ToString & "; " & ex.ToString}")
         End Try
     End Sub
@@ -310,10 +310,9 @@ Public Class TextDataViewModel
             If _textData.ActiveRichTextBox IsNot Nothing Then
                 If ext <> ".RTF" Then
                     ' Then load it as a TextFile, and set the (format of the) SaveFileDialoge to "*.txt" or whatever you wish.
-                    Dim file As New StreamReader(openFiledlg.FileName)
-                    _textData.ActiveRichTextBox.Text = file.ReadToEnd()
-                    file.Close()
-                    file = Nothing
+                    Using file As New StreamReader(openFiledlg.FileName)
+                        _textData.ActiveRichTextBox.Text = file.ReadToEnd()
+                    End Using
                     ' Text loaded as plain text leaves the caret at the start with no selection.
                     _textData.ActiveRichTextBox.SelectionStart = 0
                     _textData.ActiveRichTextBox.SelectionLength = 0
