@@ -187,7 +187,7 @@ Public Class TextDataViewModel
         MyRibbonWPF.Background = New SolidColorBrush(System.Windows.Media.Color.FromRgb(120, 190, 96))
     End Sub
     Private Sub BackgroundWhiteRibbonButton_Click()
-        MyRibbonWPF.Background = New SolidColorBrush(System.Windows.Media.Color.FromRgb(255, 255, 255))
+        MyRibbonWPF.Background = New SolidColorBrush(Colors.White)
     End Sub
 
     Private Sub Print_Click()
