@@ -278,12 +278,12 @@ Public Class TextDataViewModel
                 Else
                     _textData.ActiveRichTextBox.SaveFile(saveFiledlg.FileName, RichTextBoxStreamType.RichText)
                 End If
-                saveFiledlg.Title = "Editor: " & saveFiledlg.FileName.ToString
+                saveFiledlg.Title = "Editor: " & saveFiledlg.FileName
             ElseIf _textData.ActiveTextBox IsNot Nothing Then
                 Using fs2 As New StreamWriter(saveFiledlg.FileName)
                     fs2.Write(_textData.ActiveTextBox.Text)
                 End Using
-                saveFiledlg.Title = "Editor: " & saveFiledlg.FileName.ToString
+                saveFiledlg.Title = "Editor: " & saveFiledlg.FileName
             End If
         Catch ex As Exception
             ' Tells the user the file was not saved, then appends one entry per failure to Log.txt
@@ -320,12 +320,10 @@ Public Class TextDataViewModel
                     ' Then just open the RTF file
                     _textData.ActiveRichTextBox.LoadFile(openFiledlg.FileName, RichTextBoxStreamType.RichText)
                 End If
-                Dim f As String = openFiledlg.FileName
                 ' Marks the freshly loaded content as unchanged, so only later edits set Modified.
                 _textData.ActiveRichTextBox.Modified = False
-                openFiledlg.Title = "Editor: " & f.ToString
+                openFiledlg.Title = "Editor: " & openFiledlg.FileName
             ElseIf _textData.ActiveTextBox IsNot Nothing Then
-                Dim f As String = openFiledlg.FileName
                 ' The plain box is used only when no rich box is set.
                 _textData.ActiveTextBox.Text = ReadTextLines(openFiledlg.FileName) 'read flat text now "Hosts"
             End If
