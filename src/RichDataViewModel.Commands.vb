@@ -1,6 +1,6 @@
 Partial Public Class RichDataViewModel
 
-    '4.3) Die Functions anlegen:
+    'Die Functions anlegen:
     '-Erneut als Partial-Klasse, aber dieses mal im Layer des ViewModels für den Textdatentyp.
 #Region "Hilfsfunktionen"
     ''' <summary>

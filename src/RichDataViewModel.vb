@@ -41,7 +41,7 @@ Public Class RichDataViewModel
     Private _cmdFontDlg As Command
     Private _cmdTest As Command
 
-    '3) Initialisierung dieser Eigenschaften im Konstruktor
+    'Initialisierung dieser Eigenschaften im Konstruktor
     Public Sub New()
         ' All commands are built here because the properties raise no change notice. A command
         ' assigned after binding would never reach a button that is already bound.
